@@ -15,8 +15,47 @@ Public Class frmAufnahme
     Private Sub frmAufnahme_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
         Dim KeyCode As System.Windows.Forms.Keys = e.KeyCode
     End Sub
+    ''' <summary>
+    ''' The keys the tooltips name: Esc, F5 or Ctrl+Space, F6 or Space (in play mode Space plays and
+    ''' stops), F9 the link at the pointer, cursor keys the bar, Ctrl+N realigns.
+    ''' </summary>
     Public Sub frmAufnahme_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 		Dim KeyCode As System.Windows.Forms.Keys = e.KeyCode
+		If KeyCode = Keys.F9 Then
+			If lblZeiger.Top = lnkTaste0.Top Then KeyCode = Keys.Escape
+			If lblZeiger.Top = lnkTaste1.Top Then KeyCode = Keys.F5
+			If lblZeiger.Top = lnkTaste2.Top Then KeyCode = Keys.F6
+		End If
+		Select Case KeyCode
+			Case Keys.Escape
+				lnkTaste0_LinkClicked(lnkTaste0, Nothing)
+			Case Keys.F5
+				lnkTaste1_LinkClicked(lnkTaste1, Nothing)
+			Case Keys.F6
+				lnkTaste2_LinkClicked(lnkTaste2, Nothing)
+			Case Keys.Space
+				If e.Control Then
+					lnkTaste1_LinkClicked(lnkTaste1, Nothing)
+				ElseIf lblAbspielModus.Visible Then
+					AbspielenAnAus()
+				Else
+					lnkTaste2_LinkClicked(lnkTaste2, Nothing)
+				End If
+			Case Keys.Left, Keys.Right
+				NextTakt(tTM.AktBer, tTM.AktTakt, IIf(KeyCode = Keys.Left, -1, 1), 1, True)
+				If tTM.RecState = 0 Then
+					tTM.StartBer = tTM.AktBer
+					tTM.StartTakt = tTM.AktTakt
+				End If
+				UpdateControls()
+			Case Keys.N
+				If Not e.Control Then Exit Sub
+				TaktAusrichten()
+			Case Else
+				Exit Sub
+		End Select
+		e.Handled = True
+		e.SuppressKeyPress = True
 	End Sub
 
 	Public Sub GotoNextBar()

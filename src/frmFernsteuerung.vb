@@ -62,7 +62,7 @@ Public Class frmFernsteuerung
             ' taken from txtWarten when settings are saved.
             Call Warte(tTM.iWarteZeit)
             'Das TakeMon-Fenster wieder aktivieren
-            CallApp(iHandle)
+            CallApp("#" & iHandle)
         Else
             'Geöffnetes Programm nicht gefunden!
             MsgBox("Die Aufnahmesoftware " & s & "wurde nicht gefunden. Sie muß den gleichen Text enthalten, der von der Software in der Taskleiste unten angezeigt wird.", MsgBoxStyle.Information, "Tasten können nicht gesendet werden")

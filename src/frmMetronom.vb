@@ -246,6 +246,9 @@ Public Class frmMetronom
         ' reaching the focused control.
         If e.KeyChar = " " Then
             e.Handled = True
+            ' With the recording control on (see cboBandStart), Space runs its next step, as the
+            ' checklist in Hinweise asks.
+            If tTM.RecMetrRemote = 3 Then Call AufnahmeHandling()
         End If
     End Sub
     ''' <summary>

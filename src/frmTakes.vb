@@ -216,6 +216,13 @@ Public Class frmTakes
                 Next
             Next
             .Visible = True
+            ' Takes already in memory (e.g. from an opened file) come first, so the new take's row
+            ' stays last.
+            Call CheckUbounds()
+            For i = 1 To UBound(tTake)
+                If tTake(i).Type = 0 And tTake(i).Take > 0 Then InsertTakes(i)
+            Next
+            Call ZeigeBewertungen()
             ' Leaves an empty last row ready for the next take.
             Call AddTake()
             .ShowCellToolTips = False
@@ -223,6 +230,9 @@ Public Class frmTakes
 
     End Sub
     Sub SetSortMode(ByVal Modus As Short)
+        For Each oSpalte As DataGridViewColumn In grdTakes.Columns
+            oSpalte.SortMode = Modus
+        Next
     End Sub
     Sub ClearRow(ByVal iRow As Short)
         If iRow < 0 Or iRow >= grdTakes.RowCount Then Exit Sub
@@ -580,8 +590,8 @@ Public Class frmTakes
     Sub ErrechneAktuelleTaktPosition()
         Dim iStart, iTakt As Short
         iStart = tTake(tTM.AktTake).TaktStart
-        ' Timer() counts seconds since midnight, so tTM.TimerStartZeit must come from Timer() as
-        ' well.
+        ' Timer() counts milliseconds since midnight, so tTM.TimerStartZeit must come from Timer()
+        ' as well.
         iTakt = iStart + GetAnzFromTime(Timer() - tTM.TimerStartZeit, iStart) - 1
         Call GetBerAndTaktFromAnz(iTakt, tTM.AktBer, tTM.AktTakt)
     End Sub
