@@ -56,6 +56,8 @@ Public Class ModulTests
         Assert.Equal(2S, GetAnzFromTime(2999, 4))
         Assert.Equal(2S, GetAnzFromTime(100000, 6))
         tTake = {Nothing, TestDaten.Take(1, 0, 2, 4)}
+        ' The player (device 0) uses slot 1.
+        My.MyProject.Forms.frmMidi.cboAuswahl.SelectedIndex = 0
         tTake(1).AufnahmeStart(1) = 60000
         tTM.AktTake = 1
         tTM.AktBer = 2 : tTM.AktTakt = 0

@@ -1,0 +1,68 @@
+''' <summary>
+''' The recording windows: the keys of "Position &amp; Status" and the takes table over loaded takes.
+''' </summary>
+Public Class AufnahmeTests
+    Implements IDisposable
+
+    Private ReadOnly frm As frmTakeMon = My.MyProject.Forms.frmTakeMon
+
+    Public Sub New()
+        TestDaten.Struktur()
+        CTM.FernsteuerungSets(1)
+        frm.SetAktBereich(0, 0)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        frm.ToolStripButtonRec.Checked = False
+    End Sub
+
+    Private Sub Taste(ByVal Key As Keys)
+        My.MyProject.Forms.frmAufnahme.frmAufnahme_KeyDown(Nothing, New KeyEventArgs(Key))
+    End Sub
+
+    <Fact>
+    Public Sub TastenSteuernDieAufnahmeWieIhreLinks()
+        frm.ToolStripButtonRec.Checked = True
+        Dim frmA As frmAufnahme = My.MyProject.Forms.frmAufnahme
+        Assert.True(frmA.Visible)
+        Assert.True(My.MyProject.Forms.frmTakes.Visible)
+
+        Taste(Keys.Right)
+        Taste(Keys.Right)
+        Assert.Equal({1S, 2S, 1S, 2S}, {tTM.AktBer, tTM.AktTakt, tTM.StartBer, tTM.StartTakt})
+
+        Taste(Keys.F5)
+        Assert.Equal(1S, tTM.RecState)
+        Assert.Equal("Band pausieren", frmA.lnkTaste1.Text)
+        Taste(Keys.Escape)
+        Assert.Equal(0S, tTM.RecState)
+        Taste(Keys.F9)
+        Assert.Equal(1S, tTM.RecState)
+        Taste(Keys.Space Or Keys.Control)
+        Assert.Equal(0S, tTM.RecState)
+
+        frm.ToolStripButtonRec.Checked = False
+        Assert.Null(Application.OpenForms("frmAufnahme"))
+    End Sub
+
+    <Fact>
+    Public Sub TaketabelleZeigtGeladeneTakes()
+        tTake = {Nothing, TestDaten.Take(1, 0, 2, 2), TestDaten.Take(2, 0, 5, 1), TestDaten.Take(2, 2, 6, 1, 4)}
+        tTake(1).Notiz = "x"
+        tTake(2).AufnahmeStart(1) = 61000
+        My.MyProject.Forms.frmMidi.cboAuswahl.SelectedIndex = 1
+        frm.ToolStripButtonRec.Checked = True
+        Dim grd As DataGridView = My.MyProject.Forms.frmTakes.grdTakes
+
+        Assert.Equal(3, grd.RowCount)
+        Assert.Equal({"001x", "002", "003"}, {grd.Item("Take", 0).Value, grd.Item("Take", 1).Value, grd.Item("Take", 2).Value})
+        Assert.Equal("0:01:01", grd.Item("Startzeit", 1).Value)
+        Assert.Equal("1-2", grd.Item("Von", 0).Value)
+        For iTakt As Integer = 2 To 4
+            Assert.Equal(Color.Green.ToArgb, grd.Item(iTakt + 5, 0).Style.BackColor.ToArgb)
+        Next
+        Assert.Equal("", CStr(grd.Item(1 + 5, 0).Value))
+        Assert.Equal("4", grd.Item(6 + 5, 1).Value)
+    End Sub
+
+End Class
