@@ -32,7 +32,7 @@ display() {
 }
 
 # Mono takes the designers' "Microsoft Sans Serif" as a wider, taller font, which the 16 pixel rows
-# of the takes table cannot show; Liberation Sans has its metrics.
+# of the takes table cannot show; Nimbus Sans (Helvetica metrics) fits them.
 fonts() {
   FONTCONFIG_FILE="${TMPDIR:-/tmp}/takemon-fonts.conf"
   cat > "$FONTCONFIG_FILE" <<'XML'
@@ -42,7 +42,7 @@ fonts() {
   <include ignore_missing="yes">/etc/fonts/fonts.conf</include>
   <match target="pattern">
     <test name="family"><string>Microsoft Sans Serif</string></test>
-    <edit name="family" mode="assign" binding="strong"><string>Liberation Sans</string></edit>
+    <edit name="family" mode="assign" binding="strong"><string>Nimbus Sans</string></edit>
   </match>
 </fontconfig>
 XML
@@ -55,9 +55,10 @@ case "${1:-}" in
     regservice
     display
     fonts
-    # The tests write settings (licence dates, window positions): into a home of their own.
-    HOME="$(mktemp -d)" mono "$NUGET/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" \
-      tests/bin/Debug/net48/TakeMon.Tests.dll -noshadow
+    # The runner sits beside the tests, so that Application.StartupPath holds Data/ (the metronome's
+    # clicks) as it does beside TakeMon.exe; the tests write settings into a home of their own.
+    cp -r "$NUGET/xunit.runner.console/2.9.3/tools/net472/." tests/bin/Debug/net48/
+    HOME="$(mktemp -d)" mono tests/bin/Debug/net48/xunit.console.exe tests/bin/Debug/net48/TakeMon.Tests.dll -noshadow
     ;;
   start)
     build

@@ -42,7 +42,7 @@ Partial Class FrmReg
         Me.txtHardwareCode.Name = "txtHardwareCode"
         Me.txtHardwareCode.ReadOnly = True
         Me.txtHardwareCode.Size = New System.Drawing.Size(100, 20)
-        Me.txtHardwareCode.TabIndex = 0
+        Me.txtHardwareCode.TabStop = False
         '
         'Label2, txtCode
         '
@@ -53,7 +53,7 @@ Partial Class FrmReg
         Me.txtCode.Location = New System.Drawing.Point(130, 86)
         Me.txtCode.Name = "txtCode"
         Me.txtCode.Size = New System.Drawing.Size(140, 20)
-        Me.txtCode.TabIndex = 1
+        Me.txtCode.TabIndex = 0
         '
         'cmdFreischalten
         '

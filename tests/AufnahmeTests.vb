@@ -1,5 +1,6 @@
 ''' <summary>
-''' The recording windows: the keys of "Position &amp; Status" and the takes table over loaded takes.
+''' The recording windows: the keys of "Position &amp; Status" and of the metronome, and the takes
+''' table over loaded takes.
 ''' </summary>
 Public Class AufnahmeTests
     Implements IDisposable
@@ -43,6 +44,23 @@ Public Class AufnahmeTests
 
         frm.ToolStripButtonRec.Checked = False
         Assert.Null(Application.OpenForms("frmAufnahme"))
+    End Sub
+
+    <Fact>
+    Public Sub LeertasteImMetronomStartetDasBand()
+        frm.ToolStripButtonRec.Checked = True
+        My.MyProject.Forms.frmMidi.cboAuswahl.SelectedIndex = 1
+        tGer(1).OutDev = 1
+        CMidi.MIDIOutOpen(1)
+        Dim frmM As frmMetronom = My.MyProject.Forms.frmMetronom
+        frmM.Show()
+        frmM.cboBandStart.SelectedIndex = 1
+
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmM, {New KeyPressEventArgs(" "c)})
+        Assert.Equal(1S, tTM.RecState)
+
+        frmM.Close()
+        CMidi.midiOutClose(1)
     End Sub
 
     <Fact>
