@@ -552,15 +552,15 @@ Public Class frmAufnahme
     End Sub
 
     ''' <summary>
-    ''' Marks the current entry as a false start (Type 1) covering 1 + AktTakt - StartTakt bars,
-    ''' e.g. start 3 and current 7 gives 5. It then appends a Type 0 entry with the same take number
-    ''' and TaktStart and makes that entry current.
+    ''' Marks the current entry as a false start (Type 1) covering its bars from TaktStart to the
+    ''' current bar, both counted from the beginning, e.g. start 3 and current 7 gives 5. It then
+    ''' appends a Type 0 entry with the same take number and TaktStart and makes that entry current.
     ''' </summary>
     Private Sub AddFehlStart()
         Dim UBTMP As Int16
         With tTake(tTM.AktTake)
             .Type = 1
-            .TaktAnz = CShort(1 + (tTM.AktTakt - tTM.StartTakt))
+            .TaktAnz = CShort(1 + (GetTaktAnzFromBeginning(tTM.AktBer, tTM.AktTakt) - .TaktStart))
             .Notiz = "Fehlstart"
         End With
         UBTMP = UBound(tTake) + 1

@@ -248,7 +248,7 @@ Public Class frmMetronom
             e.Handled = True
             ' With the recording control on (see cboBandStart), Space runs its next step, as the
             ' checklist in Hinweise asks.
-            If tTM.RecMetrRemote = 3 Then Call AufnahmeHandling()
+            If cboBandStart.SelectedIndex > 0 Then Call AufnahmeHandling()
         End If
     End Sub
     ''' <summary>

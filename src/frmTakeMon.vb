@@ -33,6 +33,10 @@ Public Class frmTakeMon
             e.Cancel = True
             Exit Sub
         End If
+        'Offene Fenster schließen: jedes speichert dabei seine Position
+        For Each oForm As Form In New ArrayList(Application.OpenForms)
+            If oForm IsNot Me Then oForm.Close()
+        Next
         Call CloseAllDevs()
         Call SetUserFormPropertys(Me)
     End Sub
@@ -293,6 +297,7 @@ Public Class frmTakeMon
         tTM.AktBer = iBer
         tTM.AktTakt = Math.Min(tTM.AktTakt, UBound(tAbschnitt(iBer).Takt))
         Call ZeigeTakte(iBer)
+        Call AuswahlBerechnen(grdStruktur)
         tSys.DataSaved(False)
     End Sub
 
@@ -337,6 +342,7 @@ Public Class frmTakeMon
         End With
         tSys.NoControlEvents = False
         Call StrukturZeile(iAnzeigeBer)
+        Call AuswahlBerechnen(grdTakte)
         tSys.DataSaved(False)
     End Sub
 

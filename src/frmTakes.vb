@@ -388,9 +388,8 @@ Public Class frmTakes
     End Function
     Function GetRowFromTake(ByVal iTake As Short) As Integer
         Dim iRow As Short = -1
-        Dim sTake As String = GetTakeFormat(iTake, 3)
         For i As Integer = 0 To grdTakes.Rows.Count - 1
-            If grdTakes.Item("Take", i).Value = sTake Then
+            If Val(grdTakes.Item("Take", i).Value) = iTake Then
                 iRow = i
                 Exit For
             End If

@@ -47,20 +47,51 @@ Public Class AufnahmeTests
     End Sub
 
     <Fact>
-    Public Sub LeertasteImMetronomStartetDasBand()
+    Public Sub LeertasteImMetronomStartetDasBandNurMitAufnahmekontrolle()
         frm.ToolStripButtonRec.Checked = True
         My.MyProject.Forms.frmMidi.cboAuswahl.SelectedIndex = 1
         tGer(1).OutDev = 1
         CMidi.MIDIOutOpen(1)
         Dim frmM As frmMetronom = My.MyProject.Forms.frmMetronom
+        Dim Leertaste = Sub() GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmM, {New KeyPressEventArgs(" "c)})
         frmM.Show()
         frmM.cboBandStart.SelectedIndex = 1
+        frmM.cboBandStart.SelectedIndex = 0
+        Leertaste()
+        frmM.cboBandStart.SelectedIndex = 1
 
-        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmM, {New KeyPressEventArgs(" "c)})
+        Leertaste()
         Assert.Equal(1S, tTM.RecState)
 
         frmM.Close()
         CMidi.midiOutClose(1)
+    End Sub
+
+    <Fact>
+    Public Sub FehlstartZaehltDieTakteUeberDenAbschnitt()
+        frm.ToolStripButtonRec.Checked = True
+        Taste(Keys.F5)
+        Taste(Keys.F6)
+        For i As Integer = 1 To 5
+            Taste(Keys.Right)
+        Next
+        Dim iTake As Short = tTM.AktTake
+        Taste(Keys.F5)
+        Taste(Keys.Escape)
+
+        Assert.Equal(1S, tTake(iTake).Type)
+        Assert.Equal(6S, tTake(iTake).TaktAnz)
+    End Sub
+
+    <Fact>
+    Public Sub BewertungEinesMarkiertenTakesInSeinerZeile()
+        frm.ToolStripButtonRec.Checked = True
+        Dim grd As DataGridView = My.MyProject.Forms.frmTakes.grdTakes
+        frm.MarkeXToolStripMenuItem.PerformClick()
+        Assert.Equal("001x", grd.Item("Take", 0).Value)
+
+        frm.Bewertung5ToolStripMenuItem.PerformClick()
+        Assert.Equal("5", grd.Item(1 + 5, 0).Value)
     End Sub
 
     <Fact>

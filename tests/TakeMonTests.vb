@@ -13,6 +13,7 @@ Public Class TakeMonTests
         frm.grdStruktur.Item("colName", 0).Value = "Intro"
         frm.grdStruktur.Item("colTakte", 0).Value = "4"
         frm.grdStruktur.Item("colDauer", 0).Value = "1500"
+        Assert.Equal(6000, tTM.SelZeit)
         frm.ToolStripButtonAbschnitt.PerformClick()
         frm.grdStruktur.Item("colTaktart", 1).Value = "3/4"
 
