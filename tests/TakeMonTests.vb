@@ -79,4 +79,18 @@ Public Class TakeMonTests
         Assert.Equal("0:01:55", frm.lblDifferenz.Text)
     End Sub
 
+    <Fact>
+    Public Sub BeendenSchliesstDieFensterMitIhrenPositionen()
+        Dim frmG As frmMidi = My.MyProject.Forms.frmMidi
+        SaveSetting("Takemon", frmG.Name, "Left", "0")
+        frmG.Show()
+        frmG.Left = 321
+        tSys.DataSaved(True)
+        ' The main window is not shown here (its start asks for the registration): a handle
+        ' lets Close run its FormClosing.
+        Dim h As IntPtr = frm.Handle
+        frm.Close()
+        Assert.Equal("321", GetSetting("Takemon", frmG.Name, "Left"))
+    End Sub
+
 End Class
