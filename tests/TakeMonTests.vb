@@ -82,7 +82,6 @@ Public Class TakeMonTests
     <Fact>
     Public Sub BeendenSchliesstDieFensterMitIhrenPositionen()
         Dim frmG As frmMidi = My.MyProject.Forms.frmMidi
-        SaveSetting("Takemon", frmG.Name, "Left", "0")
         frmG.Show()
         frmG.Left = 321
         tSys.DataSaved(True)
