@@ -4,7 +4,7 @@ Public Class CMidi
 
 #Region "MidiIn"
 
-    Public Declare Function midiInOpen Lib "winmm.dll" (ByRef lphMidiIn As Integer, ByVal uDeviceID As Integer, ByVal dwCallback As MidiIN_ProcDelegate, ByVal dwInstance As Integer, ByVal dwFlags As Long) As Integer
+    Public Declare Function midiInOpen Lib "winmm.dll" (ByRef lphMidiIn As Integer, ByVal uDeviceID As Integer, ByVal dwCallback As MidiIN_ProcDelegate, ByVal dwInstance As Integer, ByVal dwFlags As Integer) As Integer
     Public Declare Function midiInStart Lib "winmm.dll" (ByVal hMidiIn As Integer) As Integer
     Public Declare Function midiInGetNumDevs Lib "winmm.dll" () As Integer
     Public Declare Function midiInGetDevCaps Lib "winmm.dll" Alias "midiInGetDevCapsA" (ByVal uDeviceID As Integer, ByRef lpCaps As MidiInCaps, ByVal uSize As Integer) As Integer
@@ -13,7 +13,7 @@ Public Class CMidi
     Public Declare Function midiInAddBuffer Lib "WINMM.DLL" (ByVal hMidiIn As Integer, ByRef lpMidiInHdr As MIDIHDR, ByVal uSize As Integer) As Integer
     Public Declare Function midiInReset Lib "winmm.dll" (ByVal hMidiIn As Integer) As Integer
     Public Declare Function midiInStop Lib "winmm.dll" (ByVal hMidiIn As Integer) As Integer
-    Public Declare Function midiInClose Lib "winmm.dll" (ByVal hMidiIn As Long) As Integer
+    Public Declare Function midiInClose Lib "winmm.dll" (ByVal hMidiIn As Integer) As Integer
     Public Declare Function midiInGetErrorText Lib "winmm.dll" Alias "midiInGetErrorTextA" (ByVal err As Integer, ByVal lpText As String, ByVal uSize As Integer) As Integer
 
     Public Declare Function midiStreamOpen Lib "winmm.dll" (ByRef phms As Integer, ByRef puDeviceID As Integer, ByVal cMidi As Integer, ByVal dwCallback As Integer, ByVal dwInstance As Integer, ByVal fdwOpen As Integer) As Integer
@@ -41,6 +41,8 @@ Public Class CMidi
     ''' 15.
     ''' </summary>
     Public Shared tMidiHdr(31) As MIDIHDR
+    ' Pinned like SysexMemory: winmm keeps the address of each queued header and writes to it.
+    Public Shared gchHdr As GCHandle = GCHandle.Alloc(tMidiHdr, GCHandleType.Pinned)
     ''' <summary>
     ''' Index 0 is never used as a device, since every loop and guard starts at 1. A device whose
     ''' InDev or OutDev is 0 is set to "Aus".
@@ -90,9 +92,11 @@ Public Class CMidi
         Dim n As Short
         Dim l As Integer
         If GerNr < 1 Then Return False
-        ' Closing first means reopening a device does not leave the old handle open.
-        midiInClose(GerNr)
+        ' Closing first means reopening a device does not leave the old handle open. Closing sets
+        ' InDev to "Aus", so the device is read before and put back after.
         n = tGer(GerNr).InDev - 1
+        midiInClose(GerNr)
+        tGer(GerNr).InDev = n + 1
         If n < 0 Then Return False
         ' &H30000 is CALLBACK_FUNCTION, so winmm calls the delegate kept in nMidiIN_ProcDelegate.
         l = midiInOpen(MidiInHandle, n, nMidiIN_ProcDelegate, 0, &H30000)
@@ -125,7 +129,7 @@ Public Class CMidi
             MMCRecive(GerNr) = False
             err = midiInStop(n)
             If err Then ShowMidiInErr(CType(err, Int16), "midiInStop")
-            err = midiInClose(CLng(n))
+            err = midiInClose(n)
             If err Then ShowMidiInErr(CType(err, Int16), "midiInClose")
             ' Setting InDev to 0 leaves the device as "Aus", so it has to be picked again before
             ' it can reopen.
@@ -202,12 +206,14 @@ Public Class CMidi
     Public Shared Function MIDIOutOpen(ByVal GerNr As Short) As Boolean
         Dim err As Int32
         Dim n As Short
-        midiOutClose(GerNr)
+        ' Closing sets OutDev to "Aus", so the device is read before and put back after.
         n = tGer(GerNr).OutDev - 1
+        midiOutClose(GerNr)
+        tGer(GerNr).OutDev = n + 1
         ' OutDev 0 stands for "Aus", so nothing is opened.
         If tGer(GerNr).OutDev = 0 Then Return False
         err = MIDIOutOpen(MidiOutHandle, n, 0, 0, 0)
-        If err Then ShowMidiOutError(CType(err, Int16))
+        If err Then ShowMidiOutError(CType(err, Int16)) : Return False
         tGer(GerNr).OutHandle = MidiOutHandle
         Return Not (MidiOutHandle = 0)
     End Function
@@ -262,11 +268,14 @@ Public Class CMidi
         n = midiOutPrepareHeader(iHdl, x, Len(x))
         If n Then
             ShowMidiOutError(CType(n, Int16), "PrepareHeader")
+            h.Free()
             Exit Sub
         End If
         n = midiOutLongMsg(iHdl, x, Len(x))
         If n Then
             ShowMidiOutError(CType(n, Int16), "MidiOutLongMsg")
+            midiOutUnprepareHeader(iHdl, x, Len(x))
+            h.Free()
             Exit Sub
         End If
         n = midiOutUnprepareHeader(iHdl, x, Len(x))

@@ -50,6 +50,9 @@ Public Class CTM
         ' stay in place.
         If oForm.WindowState = FormWindowState.Maximized Then
             SaveSetting(sKey, oForm.Name, "Max", "True")
+        ElseIf oForm.WindowState = FormWindowState.Minimized Then
+            ' Minimized, the window has only a placeholder position and size, so the bounds from an
+            ' earlier save stay in place.
         Else
             SaveSetting(sKey, oForm.Name, "Max", "False")
             i = oForm.Top
@@ -129,14 +132,14 @@ Public Class CTM
 
 
     ''' <summary>
-    ''' A ";" follows every element, including the last: {"a","b"} becomes "a;b;".
+    ''' A ";" stands between the elements: {"a","b"} becomes "a;b", which Split reads back as it was.
     ''' </summary>
     Private Shared Function ArrayToString(ByVal sArray() As String) As String
         Dim sRet As String = ""
         Dim i As Short
 
         For i = 0 To UBound(sArray)
-            sRet = sRet & sArray(i) & ";"
+            sRet = sRet & IIf(i > 0, ";", "") & sArray(i)
         Next i
 
         Return sRet
@@ -193,9 +196,10 @@ Public Class CTM
         sRet = sDatei
         i = InStrRev(sRet, ".")
 
-        ' Requiring i > 1 keeps a leading dot as part of the name. "C:\a\take.mid" with ".wav"
-        ' gives "C:\a\take.wav".
-        If i > 1 Then
+        ' Only a dot after the last backslash, and not the name's first character, starts the
+        ' extension. "C:\a\take.mid" with ".wav" gives "C:\a\take.wav", and "C:\a.b\take" gives
+        ' "C:\a.b\take.wav".
+        If i > InStrRev(sRet, "\") + 1 Then
             sRet = Mid(sRet, 1, i - 1)
         End If
 

@@ -55,8 +55,8 @@ Public Class frmFernsteuerung
         ' this program to the front again.
         iHandle = Process.GetCurrentProcess.Id
         If CallApp(s) Then
-            'Fenster aktiv: Tasten senden
-            Windows.Forms.SendKeys.SendWait(txtTasten.Text)
+            'Fenster aktiv: Tasten senden ("(Leertaste)" steht für " ", wie in cmdOK_Click)
+            Windows.Forms.SendKeys.SendWait(IIf(txtTasten.Text = "(Leertaste)", " ", txtTasten.Text))
 
             ' The pause comes between sending the keys and switching focus back. Its length is
             ' taken from txtWarten when settings are saved.
@@ -84,8 +84,8 @@ Public Class frmFernsteuerung
                     MidiSend(i, txtMidi.Text)
                 End If
             End If
-        Catch 'im Designer löst der untere Teil eine Fehermeldung aus. Die kann ignoriert werden, wenn auch
-            'sehr unschön
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Midi-Befehl nicht gesendet")
         End Try
     End Sub
 

@@ -361,12 +361,14 @@ Public Class frmMetronom
                 Call .SetAktBereich(0, 0)
             End With
         Catch eEx As Exception
-
+            MsgBox(eEx.Message, MsgBoxStyle.Critical, "Timing nicht übernommen")
         End Try
     End Sub
     Private Sub txtZeit_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtZeit.Leave
         Dim sFullZeit As String = FullZeit(txtZeit.Text)
         Dim LenMS As Long = ZeitToMS(sFullZeit, 0)
+        ' Without a selection there are no bars to share the time.
+        If tTM.SelAnz = 0 Then Exit Sub
         Call NeueZeit(LenMS / tTM.SelAnz)
         chkRelativ.Checked = True
     End Sub

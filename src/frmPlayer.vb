@@ -22,9 +22,9 @@ Public Class frmPlayer
         If e.Control Then
             Select Case e.KeyCode
                 Case Keys.Y
-                    ' Ctrl+Y imports into the column of the takes grid's current cell, so that
-                    ' grid needs a current cell.
-                    frmTakes.ZeitImport(CShort(frmTakes.grdTakes.CurrentCell.ColumnIndex))
+                    ' Ctrl+Y imports into the column of the takes grid's current cell; without
+                    ' one nothing is imported.
+                    If frmTakes.grdTakes.CurrentCell IsNot Nothing Then frmTakes.ZeitImport(CShort(frmTakes.grdTakes.CurrentCell.ColumnIndex))
             End Select
         End If
 

@@ -25,12 +25,12 @@ Public Class frmTakeInfos
 
 
         If iTakeNr <= 0 Then
-            ' The match ignores the take number and the Type argument, and the last matching entry
-            ' wins. Pressing the same rating button twice on the same bar reuses one entry instead
-            ' of adding another.
+            ' Only a rating (Type TT_BEWERTUNG) is matched, ignoring the take number, and the last
+            ' matching entry wins. Pressing the same rating button twice on the same bar reuses one
+            ' entry instead of adding another.
             For s = 1 To tUBound
                 iID = s
-                If tTake(iID).Type = TT_BEWERTUNG And tTake(iID).TaktStart = Takt And tTake(iID).TaktAnz = Takte And tTake(iID).Bewertung = Bewertung Then
+                If Type = TT_BEWERTUNG And tTake(iID).Type = TT_BEWERTUNG And tTake(iID).TaktStart = Takt And tTake(iID).TaktAnz = Takte And tTake(iID).Bewertung = Bewertung Then
                     iTakeNr = s
                     tTE = 5
                 End If
@@ -132,7 +132,8 @@ Public Class frmTakeInfos
         Dim iKey As Short
 
 
-        If tTM.btnBewertung Is Nothing Then
+        ' A window opened again has new buttons: the array then points at those of the closed one.
+        If tTM.btnBewertung Is Nothing OrElse tTM.btnBewertung(1).IsDisposed Then
             ReDim tTM.btnBewertung(7)
             tTM.btnBewertung(1) = cmdBew1
             tTM.btnBewertung(2) = cmdBew2
@@ -316,11 +317,14 @@ Public Class frmTakeInfos
         If RecTime Then
             Zeitpunkt = frmMidi.GetRecPos(-1)
         End If
+        If grdTakeInfo.CurrentCell Is Nothing Then Exit Sub
         With grdTakeInfo.CurrentCell
             Spalte = .ColumnIndex
             Zeile = .RowIndex
             ID = Val(grdTakeInfo.Item("ID", Zeile).Value)
         End With
+        ' As in SaveZeile and cmdDel, a row without a valid tTake index is left alone.
+        If ID < 1 Or ID > UBound(tTake) Then Exit Sub
         Merker = ID
 
         tTake(ID).AufnahmeStart(Gerät) = Zeitpunkt

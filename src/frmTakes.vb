@@ -110,6 +110,8 @@ Public Class frmTakes
                 iCell = .ColumnIndex
                 iRow = .RowIndex
                 Dim iTake As Short = GetZeigerFromTake(Val(grdTakes.Item(0, iRow).Value))
+                ' An edited Take cell holds the new number already, so its take is the current one.
+                If iCell = 0 Then iTake = tTM.AktTake
                 Dim Text As String = .Value
                 With tTake(iTake)
                     Select Case iCell
@@ -794,6 +796,8 @@ Public Class frmTakes
             If iRow = -1 Then iRow = .RowIndex
             iZeiger = GetZeigerFromTake(grdTakes.Item(0, iRow).Value)
         End With
+        ' A row whose take is no longer known gets no time.
+        If iZeiger < 0 Then Exit Sub
         Select Case iCol
             Case 1
                 Call SetStartzeit(iZeiger, PosTime, iGer)

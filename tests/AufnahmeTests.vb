@@ -53,7 +53,7 @@ Public Class AufnahmeTests
         tGer(1).OutDev = 1
         CMidi.MIDIOutOpen(1)
         Dim frmM As frmMetronom = My.MyProject.Forms.frmMetronom
-        Dim Leertaste = Sub() GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmM, {New KeyPressEventArgs(" "c)})
+        Dim Leertaste = Sub() TestDaten.Ereignis(frmM, "OnKeyPress", New KeyPressEventArgs(" "c))
         frmM.Show()
         frmM.cboBandStart.SelectedIndex = 1
         frmM.cboBandStart.SelectedIndex = 0
@@ -65,6 +65,23 @@ Public Class AufnahmeTests
 
         frmM.Close()
         CMidi.midiOutClose(1)
+    End Sub
+
+    <Fact>
+    Public Sub ZeitImMetronomTeiltSichAufDieAuswahl()
+        Dim frmM As frmMetronom = My.MyProject.Forms.frmMetronom
+        frmM.Show()
+        tTM.SelAnz = 2
+        frmM.txtZeit.Text = "0:00:05"
+        TestDaten.Ereignis(frmM.txtZeit, "OnLeave", EventArgs.Empty)
+        Assert.Equal("2500", frmM.txtTaktLen.Text)
+
+        ' Without a selection the time has no bars to go to.
+        tTM.SelAnz = 0
+        frmM.txtZeit.Text = "0:00:04"
+        TestDaten.Ereignis(frmM.txtZeit, "OnLeave", EventArgs.Empty)
+        Assert.Equal("2500", frmM.txtTaktLen.Text)
+        frmM.Close()
     End Sub
 
     <Fact>
@@ -92,6 +109,55 @@ Public Class AufnahmeTests
 
         frm.Bewertung5ToolStripMenuItem.PerformClick()
         Assert.Equal("5", grd.Item(1 + 5, 0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub TakeInDerTabelleUmbenennen()
+        frm.ToolStripButtonRec.Checked = True
+        Dim grd As DataGridView = My.MyProject.Forms.frmTakes.grdTakes
+        grd.CurrentCell = grd.Item("Take", 0)
+        grd.BeginEdit(True)
+        grd.EditingControl.Text = "7"
+        grd.EndEdit()
+        Assert.Equal(7S, tTake(tTM.AktTake).Take)
+        Assert.Equal("007", grd.Item("Take", 0).Value)
+
+        ' Take-Infos' "Löschen" marks the take -1 and leaves its row: the row takes no tape position.
+        tTake(tTM.AktTake).Take = -1
+        frm.ZeitEintragenToolStripMenuItem.PerformClick()
+        Assert.Equal("0:00:00", grd.Item("Startzeit", 0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub StrgYImPlayerTraegtDieBandpositionEin()
+        Dim frmP As frmPlayer = My.MyProject.Forms.frmPlayer
+        ' No takes window, so no cell to take the position.
+        TestDaten.Ereignis(frmP, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.Y))
+
+        frm.ToolStripButtonRec.Checked = True
+        Dim grd As DataGridView = My.MyProject.Forms.frmTakes.grdTakes
+        grd.CurrentCell = grd.Item("Startzeit", 0)
+        My.MyProject.Forms.frmMidi.SetPlayPos(61000, 1, 1)
+        TestDaten.Ereignis(frmP, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.Y))
+        Assert.Equal("0:01:01", grd.Item("Startzeit", 0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub TakeInfoNebenEinerBewertung()
+        tTake = {Nothing, TestDaten.Take(1, 0, 1, 2)}
+        frm.ToolStripButtonRec.Checked = True
+        Dim frmI As frmTakeInfos = My.MyProject.Forms.frmTakeInfos
+        frmI.Show()
+        ' The list shows no entry yet, so Ctrl+Y has no row to write the position to.
+        TestDaten.Ereignis(frmI, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.Y))
+
+        frm.Bewertung0ToolStripMenuItem.PerformClick()
+        frmI.lstType.SelectedIndex = 3
+        frmI.cmdNeu.PerformClick()
+        Assert.Equal(4, UBound(tTake))
+        Assert.Equal({2S, 0S}, {tTake(3).Type, tTake(3).Bewertung})
+        Assert.Equal(3S, tTake(4).Type)
+        frmI.Close()
     End Sub
 
     <Fact>

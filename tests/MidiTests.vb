@@ -54,6 +54,9 @@ Public Class MidiTests
         frm.cboAuswahl.SelectedIndex = 1
         frm.cboMidiIn.SelectedIndex = 1
         frm.cboMidiOut.SelectedIndex = 1
+        ' Opening an open device again reopens it.
+        Assert.True(CMidi.midiInOpen(1))
+        Assert.True(CMidi.MIDIOutOpen(1))
         Assert.NotEqual(0, tGer(1).InHandle)
         Assert.NotEqual(0, tGer(1).OutHandle)
 
@@ -73,6 +76,13 @@ Public Class MidiTests
         Assert.Equal(0, tGer(1).InHandle)
         MidiSend(1, "F1 0C 00")
         Assert.Equal(0, qMM.Count)
+
+        ' A device that is not there stays closed, after a message.
+        tGer(2).OutDev = 2
+        Dim t As Timer = TestDaten.MeldungenSchliessen()
+        Assert.False(CMidi.MIDIOutOpen(2))
+        t.Stop()
+        Assert.Equal(0, tGer(2).OutHandle)
     End Sub
 
 End Class

@@ -40,4 +40,27 @@ Module TestDaten
         ReDim Take.AufnahmeStart(2)
     End Function
 
+    ''' <summary>
+    ''' Raises an event of a control as a user's input would, e.g. "OnKeyDown" with Ctrl+Y.
+    ''' </summary>
+    Sub Ereignis(ByVal c As Control, ByVal sMethode As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(sMethode, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
+    ''' <summary>
+    ''' Closes each message box that the program shows, until the returned timer is stopped.
+    ''' </summary>
+    Function MeldungenSchliessen() As Timer
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim f(Application.OpenForms.Count - 1) As Form
+                               CType(Application.OpenForms, System.Collections.ICollection).CopyTo(f, 0)
+                               For Each frm As Form In f
+                                   If frm.GetType.Name = "MessageBoxForm" Then frm.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
 End Module

@@ -171,7 +171,7 @@ API int32_t midiInGetDevCapsA(int32_t id, void *caps, int32_t size)
     return get_caps(id, caps, size, buf, sizeof buf, 128, "TakeMon Loopback In");
 }
 
-API int32_t midiInOpen(int32_t *lph, int32_t id, midi_in_cb cb, int32_t instance, int64_t flags)
+API int32_t midiInOpen(int32_t *lph, int32_t id, midi_in_cb cb, int32_t instance, int32_t flags)
 {
     if ((flags & CALLBACK_TYPEMASK) != CALLBACK_FUNCTION)
         cb = NULL;                          /* only function callbacks are served */
@@ -181,7 +181,7 @@ API int32_t midiInOpen(int32_t *lph, int32_t id, midi_in_cb cb, int32_t instance
 API int32_t midiInStart(int32_t h) { return handle_op(h, 1, 1); }
 API int32_t midiInStop(int32_t h)  { return handle_op(h, 1, 2); }
 API int32_t midiInReset(int32_t h) { return handle_op(h, 1, 2); }
-API int32_t midiInClose(int64_t h) { return handle_op(h, 1, 3); }
+API int32_t midiInClose(int32_t h) { return handle_op(h, 1, 3); }
 
 API int32_t midiInPrepareHeader(int32_t h, MIDIHDR32 *hdr, int32_t size)
 { return header_op(h, 1, hdr, size, MHDR_PREPARED, 0); }
