@@ -64,14 +64,14 @@ Public Class CMidi
 
     Public Shared Sub ListInDevs(ByVal c As ComboBox)
         Dim n As Short
-        Dim DevCount As Short = CType(midiInGetNumDevs(), Int16)
+        Dim DevCount As Short = midiInGetNumDevs()
         Dim sDevName As String
         Dim err As Short
 
         ' With no devices, DevI becomes an empty array and the combo gets only "Aus".
         ReDim DevI(DevCount - 1)
         For n = 0 To DevCount - 1
-            err = CType(midiInGetDevCaps(n, DevI(n), 52), Int16)
+            err = midiInGetDevCaps(n, DevI(n), 52)
             If err Then ShowMidiInErr(err) : Exit Sub
         Next
         c.Items.Clear()
@@ -100,11 +100,11 @@ Public Class CMidi
         If n < 0 Then Return False
         ' &H30000 is CALLBACK_FUNCTION, so winmm calls the delegate kept in nMidiIN_ProcDelegate.
         l = midiInOpen(MidiInHandle, n, nMidiIN_ProcDelegate, 0, &H30000)
-        If l Then ShowMidiInErr(CType(l, Int16)) : Return False
+        If l Then ShowMidiInErr(l) : Return False
         tGer(GerNr).InHandle = MidiInHandle
         '
         l = midiInStart(MidiInHandle)
-        If l Then ShowMidiInErr(CType(l, Int16)) : Return False
+        If l Then ShowMidiInErr(l) : Return False
         Return Not (MidiInHandle = 0)
     End Function
 
@@ -128,9 +128,9 @@ Public Class CMidi
             ' handle is stopped and closed.
             MMCRecive(GerNr) = False
             err = midiInStop(n)
-            If err Then ShowMidiInErr(CType(err, Int16), "midiInStop")
+            If err Then ShowMidiInErr(err, "midiInStop")
             err = midiInClose(n)
-            If err Then ShowMidiInErr(CType(err, Int16), "midiInClose")
+            If err Then ShowMidiInErr(err, "midiInClose")
             ' Setting InDev to 0 leaves the device as "Aus", so it has to be picked again before
             ' it can reopen.
             tGer(GerNr).InDev = 0
@@ -141,7 +141,7 @@ Public Class CMidi
     Public Shared Sub ShowMidiInErr(ByVal ErrNr As Short, Optional ByVal FehlerHeader As String = "MidiIn-Fehler")
         Dim t As String
         t = Space(255)
-        midiInGetErrorText(CType(ErrNr, Int32), t, 255)
+        midiInGetErrorText(ErrNr, t, 255)
         MsgBox(t, MsgBoxStyle.Critical, FehlerHeader)
     End Sub
 
@@ -213,21 +213,21 @@ Public Class CMidi
         ' OutDev 0 stands for "Aus", so nothing is opened.
         If tGer(GerNr).OutDev = 0 Then Return False
         err = MIDIOutOpen(MidiOutHandle, n, 0, 0, 0)
-        If err Then ShowMidiOutError(CType(err, Int16)) : Return False
+        If err Then ShowMidiOutError(err) : Return False
         tGer(GerNr).OutHandle = MidiOutHandle
         Return Not (MidiOutHandle = 0)
     End Function
 
     Public Shared Sub MidiOutShort(ByVal GerNr As Short, ByVal md_1 As Short, ByVal md_2 As Short, ByVal md_3 As Short)
-        Dim bytes As Integer
+        Dim err As Integer
         Dim iHdl As Integer
         '
         iHdl = tGer(GerNr).OutHandle
         If iHdl = 0 Then Exit Sub
         ' Status goes in the low byte, e.g. 90 3C 7F packs to &H7F3C90.
-        bytes = midiOutShortMsg(iHdl, md_3 * &H10000 + md_2 * &H100 + md_1)
-        If bytes Then
-            ShowMidiOutError(CType(bytes, Int16))
+        err = midiOutShortMsg(iHdl, md_3 * &H10000 + md_2 * &H100 + md_1)
+        If err Then
+            ShowMidiOutError(err)
             Exit Sub
         End If
     End Sub
@@ -238,7 +238,7 @@ Public Class CMidi
         iHdl = tGer(GerNr).OutHandle
         If Not iHdl = 0 Then
             err = midiOutClose(iHdl)
-            If err Then ShowMidiOutError(CType(err, Int16))
+            If err Then ShowMidiOutError(err)
 
             tGer(GerNr).OutDev = 0
             tGer(GerNr).OutHandle = 0
@@ -248,39 +248,37 @@ Public Class CMidi
     Public Shared Sub ShowMidiOutError(ByVal ErrNr As Short, Optional ByVal FehlerHeader As String = "MidiOut-Fehler")
         Dim t As String
         t = Space(128)
-        midiOutGetErrorText(CType(ErrNr, Int32), t, 128)
+        midiOutGetErrorText(ErrNr, t, 128)
         MsgBox(t, MsgBoxStyle.Critical, FehlerHeader)
     End Sub
 
     Public Shared Sub MidiOutLong(ByVal GerNr As Short, ByVal MidiBytes As Byte())
         Dim x As MIDIHDR
         Dim iHdl, n As Integer
-        Dim t() As Byte
         Dim h As GCHandle
         iHdl = tGer(GerNr).OutHandle
         If iHdl = 0 Then Exit Sub
-        t = MidiBytes
         ' The array is pinned so the address stored in lpData stays valid while winmm reads it.
-        h = GCHandle.Alloc(t, GCHandleType.Pinned)
+        h = GCHandle.Alloc(MidiBytes, GCHandleType.Pinned)
         x.lpData = h.AddrOfPinnedObject.ToInt32
-        x.dwBufferLength = t.Length
+        x.dwBufferLength = MidiBytes.Length
         x.dwFlags = 0
         n = midiOutPrepareHeader(iHdl, x, Len(x))
         If n Then
-            ShowMidiOutError(CType(n, Int16), "PrepareHeader")
+            ShowMidiOutError(n, "PrepareHeader")
             h.Free()
             Exit Sub
         End If
         n = midiOutLongMsg(iHdl, x, Len(x))
         If n Then
-            ShowMidiOutError(CType(n, Int16), "MidiOutLongMsg")
+            ShowMidiOutError(n, "MidiOutLongMsg")
             midiOutUnprepareHeader(iHdl, x, Len(x))
             h.Free()
             Exit Sub
         End If
         n = midiOutUnprepareHeader(iHdl, x, Len(x))
         If n Then
-            ShowMidiOutError(CType(n, Int16), "UnprepareHeader")
+            ShowMidiOutError(n, "UnprepareHeader")
             Exit Sub
         End If
         h.Free()
@@ -320,7 +318,7 @@ Public Class CMidi
         Next
         '
         SysexInStart = midiInStart(InHandle)
-        If SysexInStart Then ShowMidiInErr(CType(SysexInStart, Int16), "midiInStart")
+        If SysexInStart Then ShowMidiInErr(SysexInStart, "midiInStart")
     End Function
 
     Public Shared Function SysexInStop(ByVal iGerNr As Short) As Int32
@@ -333,13 +331,13 @@ Public Class CMidi
         BufferNr = (iGerNr - 1) * 8 'Ab hier die ersten acht Buffer dieser Ein-Instanz
         '
         n = midiInReset(Handle)
-        If n Then ShowMidiInErr(CType(n, Int16), "midiInReset") : Return n
+        If n Then ShowMidiInErr(n, "midiInReset") : Return n
         n = midiInStop(Handle)
-        If n Then ShowMidiInErr(CType(n, Int16), "midiInStop") : Return n
+        If n Then ShowMidiInErr(n, "midiInStop") : Return n
         For iBuf = BufferNr To BufferNr + 7
             n = midiInUnprepareHeader(Handle, tMidiHdr(iBuf), Len(tMidiHdr(iBuf)))
             If n Then
-                ShowMidiInErr(CType(n, Int16), "midiInUnprepareHeader: " & CInt(BufferNr))
+                ShowMidiInErr(n, "midiInUnprepareHeader: " & BufferNr)
                 Exit Function
             End If
         Next
@@ -369,9 +367,9 @@ Public Class CMidi
         End With
         Length = System.Runtime.InteropServices.Marshal.SizeOf(tMidiHdr(iNr))
         n = midiInPrepareHeader(InHandle, tMidiHdr(iNr), Length)
-        If n Then ShowMidiInErr(CType(n, Int16), "midiInPrepareHeader") : Exit Sub
+        If n Then ShowMidiInErr(n, "midiInPrepareHeader") : Exit Sub
         n = midiInAddBuffer(InHandle, tMidiHdr(iNr), Length)
-        If n Then ShowMidiInErr(CType(n, Int16), "midiInAddBuffer") : Exit Sub
+        If n Then ShowMidiInErr(n, "midiInAddBuffer") : Exit Sub
     End Sub
 
 #End Region
@@ -412,12 +410,11 @@ Public Class CMidi
                 ManageMidiShort(GerNr, msg, md_1, md_2)
             Case &H3C4 'MIM_LONGDATA
                 Dim pHdr As System.IntPtr = dwParam1
-                Dim dummy As New MIDIHDR
-                Dim t As MIDIHDR = CType(Marshal.PtrToStructure(pHdr, dummy.GetType), MIDIHDR)
+                Dim t As MIDIHDR = Marshal.PtrToStructure(pHdr, GetType(MIDIHDR))
                 Dim iBuffNr As Int32 = t.dwUser
                 If iBuffNr > 999 Then iBuffNr = 0
                 'Länge von der Midi-Message nicht abhängig machen MSGLEN-1, immer bis zum End-Flag 0xF7 interpretieren
-                Dim Bytes As Byte() = GetSysexPart(CType(iBuffNr, Int16), CType(t.dwBytesRecorded, Int16))
+                Dim Bytes As Byte() = GetSysexPart(iBuffNr, t.dwBytesRecorded)
                 If tGer(GerNr).AddBuffer Then
                     AddBuffer(iBuffNr, hmIN)
                 End If
@@ -438,11 +435,11 @@ Public Class CMidi
     End Sub
 
     Public Shared Sub ManageMidiLong(ByVal iGerNr As Short, ByVal Bytes As Byte())
-        ' Len is the upper bound, not the count, so "Len < 5" rejects messages shorter than six
-        ' bytes.
-        Dim Len As Short = CType(UBound(Bytes), Int16)
-        If Len < 5 Then Exit Sub
-        If (Not Bytes(0) = 240) Or (Not Bytes(Len) = 247) Then Exit Sub
+        ' iLetzter is the upper bound, not the count, so "iLetzter < 5" rejects messages shorter
+        ' than six bytes.
+        Dim iLetzter As Short = UBound(Bytes)
+        If iLetzter < 5 Then Exit Sub
+        If (Not Bytes(0) = 240) Or (Not Bytes(iLetzter) = 247) Then Exit Sub
         ' Byte 3 = 6 marks a machine-control command, and byte 4 selects which one.
         If Bytes(3) = 6 Then
             Select Case Bytes(4)
@@ -458,10 +455,10 @@ Public Class CMidi
                 Case 7 'Locate
                 Case 68 'Locate Absolute
                     ' The locate needs the time bytes at indexes 7 to 10 plus the closing F7.
-                    If Len < 11 Then Exit Sub 'Längenkontrolle
+                    If iLetzter < 11 Then Exit Sub 'Längenkontrolle
                     ' Mod 32 keeps the five hour bits and drops the frame-rate bits packed into
                     ' the same byte.
-                    SetPlayPos(iGerNr, CType(Bytes(7) Mod 32, Int16), Bytes(8), Bytes(9), Bytes(10))
+                    SetPlayPos(iGerNr, Bytes(7) Mod 32, Bytes(8), Bytes(9), Bytes(10))
             End Select
         End If
     End Sub
@@ -494,7 +491,7 @@ Public Class CMidi
         ' ignored.
         Select Case md_1
             Case &HF1
-                SetMidiTime(iGerNr, CType(md_2, Short))
+                SetMidiTime(iGerNr, md_2)
         End Select
     End Sub
 
@@ -526,7 +523,7 @@ Public Class CMidi
         ' The unreduced value is kept because ms is used up by the split below.
         Dim ms_keep As Integer = ms
         ' -1 takes the device selected in the combo. Index 0 is the player itself.
-        If GerNr = -1 Then GerNr = CType(frmMidi.cboAuswahl.SelectedIndex, Int16)
+        If GerNr = -1 Then GerNr = frmMidi.cboAuswahl.SelectedIndex
         If GerNr <= 0 Then
             'Damit PlayerPos nicht nur von Midi-Ereignissen gesetzt wird, sondern auch vom AXPlayer
             frmPlayer.AxPlayer.Ctlcontrols.currentPosition = ms / 1000
@@ -534,13 +531,13 @@ Public Class CMidi
             MidiCode = New Byte() {&HF0, &H7F, &H7F, &H6, &H44, &H6, &H1, &H0, &H0, &H0, &H0, &H0, &HF7}
             ' Example: 3,723,480 ms splits into 1 h, 2 min, 3 s and 480 ms, and 480 / 40 gives
             ' frame 12. Frames are 40 ms, matching SetPlayPos.
-            MidiCode(7) = CType(Int(ms / 3600000), Byte)
+            MidiCode(7) = Int(ms / 3600000)
             ms = ms - MidiCode(7) * 3600000
-            MidiCode(8) = CType(Int(ms / 60000), Byte)
+            MidiCode(8) = Int(ms / 60000)
             ms = ms - MidiCode(8) * 60000
-            MidiCode(9) = CType(Int(ms / 1000), Byte)
+            MidiCode(9) = Int(ms / 1000)
             ms = ms - MidiCode(9) * 1000
-            MidiCode(10) = CType(Int(ms / 40), Byte)
+            MidiCode(10) = Int(ms / 40)
             If tGer(GerNr).Status = 2 Then MidiSend(GerNr, "F0 7F 7F 06 01 F7")
             MidiOutLong(GerNr, MidiCode)
             If tGer(GerNr).Status = 2 Then MidiSend(GerNr, "F0 7F 7F 06 02 F7")
@@ -562,7 +559,7 @@ Public Class CMidi
 
     Public Shared Sub CloseAllDevs()
         Dim n As Short
-        For n = 1 To CType(UBound(tGer), Int16)
+        For n = 1 To UBound(tGer)
             midiInClose(n)
             midiOutClose(n)
         Next
@@ -576,10 +573,9 @@ Public Class CMidi
         Static Freq As Decimal
         Static StartCount As Decimal
         Dim Count As Decimal
-        Dim lRet As Long
         ' The frequency is queried only once, on the first call.
-        If Freq = 0 Then lRet = QueryPerformanceFrequency(Freq)
-        lRet = QueryPerformanceCounter(Count)
+        If Freq = 0 Then QueryPerformanceFrequency(Freq)
+        QueryPerformanceCounter(Count)
         GetMS = (Count - StartCount) / Freq * 1000
         If NeuStart Then StartCount = Count
     End Function
@@ -595,11 +591,11 @@ Public Class CMidi
         Static i As Integer = 0
         Dim iArrayPos, iValue As Short
         i += 1
-        iArrayPos = CType(Int(InByte / 16), Int16)
-        iValue = CType(InByte Mod 16, Int16)
+        iArrayPos = Int(InByte / 16)
+        iValue = InByte Mod 16
         ' A data byte above &H7F would give an index of 8 or more and is skipped.
         If iArrayPos < 8 Then
-            MidiTime(iArrayPos) = CType(iValue, Byte)
+            MidiTime(iArrayPos) = iValue
             If iArrayPos = 0 And i > 50 Then 'da unheimlich schnell millionen von MidiMsg reinflutschen. Bei 1000 ist interner Puffer vom sequenzer randvoll und er wird langsamer. Um den Ablauf zu vergleichmässigen jeden 50. MidiTime senden
                 Dim h As Short
                 Dim Min, Sek, Fra As Short
@@ -609,7 +605,7 @@ Public Class CMidi
                 Sek = MidiTime(3) * 16 + MidiTime(2)
                 Fra = MidiTime(1) * 16 + MidiTime(0)
                 ' Mod 32 drops the frame-rate bits that piece 7 carries above the hour.
-                SetPlayPos(iGerNr, CType(h Mod 32, Short), Min, Sek, Fra)
+                SetPlayPos(iGerNr, h Mod 32, Min, Sek, Fra)
                 i = 0
             End If
         End If
@@ -617,7 +613,7 @@ Public Class CMidi
 
     Public Shared Function GetGerNrFromInHandle(ByVal Handle As Int32) As Short
         Dim n As Short
-        For n = 1 To CType(UBound(tGer), Int16)
+        For n = 1 To UBound(tGer)
             If tGer(n).InHandle = Handle Then
                 Return n
             End If
@@ -629,7 +625,7 @@ Public Class CMidi
     Public Shared Sub SetPlayPos(ByVal iGerNr As Short, ByVal iHour As Short, ByVal iMin As Short, ByVal iSek As Short, ByVal iFra As Short)
         ' Example: 1 h, 2 min, 3 s, frame 12 gives 3,600,000 + 120,000 + 3,000 + 480 = 3,723,480
         ' ms.
-        Dim ms As Integer = CInt(1000 * 3600 * iHour) + CInt(1000 * 60 * iMin) + CInt(1000 * iSek) + CInt(40 * iFra)
+        Dim ms As Integer = 1000 * 3600 * iHour + 1000 * 60 * iMin + 1000 * iSek + 40 * iFra
         ' With -1 only the controls are refreshed.
         If iGerNr > -1 Then frmMidi.SetPlayPos(ms, iGerNr, 2)
         frmMidi.UpdateControls(-1)
