@@ -13,7 +13,6 @@ Public Class frmAufnahme
         CTM.SetUserFormPropertys(Me)
 	End Sub
     Private Sub frmAufnahme_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
-        Dim KeyCode As System.Windows.Forms.Keys = e.KeyCode
     End Sub
     ''' <summary>
     ''' The keys the tooltips name: Esc, F5 or Ctrl+Space, F6 or Space (in play mode Space plays and
@@ -84,35 +83,25 @@ Public Class frmAufnahme
     ''' section changes nothing.
     ''' </summary>
     Public Sub SetBereichTakt(Optional ByVal Bereich As Int32 = -1, Optional ByVal Takt As Int32 = -1, Optional ByVal MitAktTakt As Boolean = True, Optional ByVal MitStartTakt As Boolean = False)
-        '*Initialisieren*
-        Dim NewStarttakt As Int16 = CShort(Takt)
-        Dim NewStartbereich As Int16 = CShort(Bereich)
         'Die aktuellen Werte übernehmen
-        Dim NewTakt As Int16 = CShort(Takt)
-        Dim NewBereich As Int16 = CShort(Bereich)
-        Dim diff As Int32
-
         If Bereich = -1 Then
             Bereich = tTM.AktBer
-            NewStartbereich = tTM.StartBer
         End If
         If Takt = -1 Then
             Takt = tTM.AktTakt
-            NewStarttakt = tTM.StartTakt
         End If
 
         If Not (Bereich <= UBound(tAbschnitt) And Bereich >= 1) Then Exit Sub
-        diff = Bereich
-        If Takt > UBound(tAbschnitt(diff).Takt) Then Takt = 0
+        If Takt > UBound(tAbschnitt(Bereich).Takt) Then Takt = 0
         If MitAktTakt = True Then
-            tTM.AktBer = CShort(Bereich)
-            tTM.AktTakt = CShort(Takt)
+            tTM.AktBer = Bereich
+            tTM.AktTakt = Takt
         End If
 
         'Startposition festlegen?
         If MitStartTakt Then
-            tTM.StartBer = CShort(Bereich)
-            tTM.StartTakt = CShort(Takt)
+            tTM.StartBer = Bereich
+            tTM.StartTakt = Takt
         End If
 
         'Textboxen usw. updaten
@@ -123,12 +112,9 @@ Public Class frmAufnahme
     ''' typed text survives.
     ''' </summary>
     Public Sub UpdateControls(Optional ByVal ForceStarttakt As Boolean = True)
-        Dim diff2 As Int32
-
         'Wichtig gegen Absturz beim Programmstart
         If UBound(tAbschnitt) < 1 Then Exit Sub
 
-        diff2 = tTM.StartBer
         If txtTaktStart.Focused = False Then txtTaktStart.Text = GetTaktString(tTM.StartBer, tTM.StartTakt)
 		lblTakt.Text = GetTaktString(tTM.AktBer, tTM.AktTakt)
 		lblBereich.Text = tAbschnitt(tTM.AktBer).Notiz
@@ -143,16 +129,15 @@ Public Class frmAufnahme
 	''' subtracted.
 	''' </summary>
 	Public Sub SetBerAndTaktString(ByVal TaktString As String, Optional ByVal MitStart As Boolean = False, Optional ByVal Updaten As Boolean = False)
-		Dim STMP2() As String
-		Dim Zeichen As String = "-"
+		Dim sTeile() As String
 		Dim iBer As Int16 = 0
 		Dim iTakt As Int16 = 0
 		Dim i As Int16
 		Dim sName As String
 
-		STMP2 = Split(TaktString, Zeichen)
-		If UBound(STMP2) = 0 Then
-			iTakt = CShort(Val(STMP2(0))) 'Als Taktzahl interpretieren
+		sTeile = Split(TaktString, "-")
+		If UBound(sTeile) = 0 Then
+			iTakt = Val(sTeile(0)) 'Als Taktzahl interpretieren
 			iBer = GetNextBereich(iTakt, 0) 'Im aktuellen Bereich suchen
 			If iBer = 0 Then iBer = GetNextBereich(iTakt, 1) 'Im nächsten Bereich suchen
 			If iBer = 0 Then iBer = GetNextBereich(iTakt, -1) 'Im letzten Bereich suchen
@@ -160,15 +145,15 @@ Public Class frmAufnahme
 				iBer = 1 : iTakt = 0
 			End If
 		Else
-			sName = STMP2(0)
+			sName = sTeile(0)
 			'Bereiche durchsuchen
 			For i = 1 To UBound(tAbschnitt)
 				If LCase(tAbschnitt(i).Name) = LCase(sName) Then
 					iBer = i : Exit For
 				End If
 			Next
-			If iBer = 0 Then iBer = CShort(Val(sName))
-			iTakt = CShort(Val(STMP2(1)))
+			If iBer = 0 Then iBer = Val(sName)
+			iTakt = Val(sTeile(1))
 		End If
 
 		If iBer > UBound(tAbschnitt) Then Exit Sub
@@ -305,9 +290,8 @@ Public Class frmAufnahme
 				Select Case Taste
 					Case 0 'Bandstart zurücknehmen
 						nstate = 1
-						Dim tmpI As Int32 = tTM.AktTake
 						'Eigentlich nur wie "Takt wählen"
-						GetBerAndTaktFromAnz(tTake(tmpI).TaktStart, tTM.AktBer, tTM.AktTakt)
+						GetBerAndTaktFromAnz(tTake(tTM.AktTake).TaktStart, tTM.AktBer, tTM.AktTakt)
 					' Marks the current take as a false start and stays in state 1 on a new take
 					' entry with the same take number and bar start (see AddFehlStart).
 					Case 1 'Fehlstart -> Musik geht leiser weiter (der Musiker hat sich verspielt, da machst du einfach weiter)
@@ -330,7 +314,7 @@ Public Class frmAufnahme
                             Call frmMidi.ChangeAllRecPos(tTM.AktTake, -1000)
                             Call frmTakes.InsertTakes(tTM.AktTake)
                             nstate = 2
-                            iLastCall = CInt(GetTime(-1))
+                            iLastCall = GetTime(-1)
                         End If
 				End Select
 
@@ -358,7 +342,7 @@ Public Class frmAufnahme
         If Taste = 2 Then
             ' This is written after the Select, so the double-press check above still sees the
             ' time of the previous Taste 2.
-            iLastCall = CInt(Timer())
+            iLastCall = Timer()
         End If
 
 
@@ -374,16 +358,12 @@ Public Class frmAufnahme
     ''' </summary>
     Public Sub RecStateUpdate(ByVal NewRecState As Int16, ByVal Source As Int16, Optional ByVal Taste As Int16 = -1)
         Dim iGer As Int16
-        Dim OldState As Object
+        Dim OldState As Int16
 
         If tTM.RecState = -1 Then
             'Stoppen ist OK
             Exit Sub
         End If
-
-        Static i As Int16 = 0
-        Static j As Int16 = 0
-        Static RecZ As Int32 = 0
 
         'Set new tTM.RecState and labels
         OldState = tTM.RecState
@@ -399,8 +379,6 @@ Public Class frmAufnahme
                 lnkTaste1.Text = "Band starten"
                 lblZeiger.Top = lnkTaste1.Top
                 lnkTaste2.Text = ""
-                i = 0
-                j = 0
                 lblBandPos.BackColor = Color.White
                 If frmTakeMon.NachJedemTakeSpeichernToolStripMenuItem.Checked Then
                     Call frmTakeMon.DateiSpeichern(tTM.DateiPfad, True, True)
@@ -525,14 +503,13 @@ Public Class frmAufnahme
                 lnkTaste2.Text = "Musik startet wieder (neuer Take)"
 
                 ' Only leaving running music closes the take. TaktAnz is the absolute bar count
-                ' now minus TaktStart, e.g. started at 17 and now at 49 gives 32. CShort throws
-                ' past 32767.
+                ' now minus TaktStart, e.g. started at 17 and now at 49 gives 32.
                 If OldState = 2 Then
                     'Ende des Takes
 
                     tTake(tTM.AktTake).MusikDauer = frmMidi.GetRecDauer(0, 0)
                     'Berechnen: Takdauer zu Bandzeit
-                    tTake(tTM.AktTake).TaktAnz = CShort(GetTaktAnzFromBeginning(tTM.AktBer, tTM.AktTakt) - tTake(tTM.AktTake).TaktStart)
+                    tTake(tTM.AktTake).TaktAnz = GetTaktAnzFromBeginning(tTM.AktBer, tTM.AktTakt) - tTake(tTM.AktTake).TaktStart
                     'Update
                     Call frmTakes.InsertTakes(tTM.AktTake)
 
@@ -560,7 +537,7 @@ Public Class frmAufnahme
         Dim UBTMP As Int16
         With tTake(tTM.AktTake)
             .Type = 1
-            .TaktAnz = CShort(1 + (GetTaktAnzFromBeginning(tTM.AktBer, tTM.AktTakt) - .TaktStart))
+            .TaktAnz = 1 + (GetTaktAnzFromBeginning(tTM.AktBer, tTM.AktTakt) - .TaktStart)
             .Notiz = "Fehlstart"
         End With
         UBTMP = UBound(tTake) + 1
@@ -608,7 +585,7 @@ Public Class frmAufnahme
         ' In playback only bars inside the current take advance. For example, TaktStart 10 with
         ' TaktAnz 8 moves through bars 10 to 17.
         If tTM.RecState = -1 And CurTaktStart < tTake(tTM.AktTake).TaktStart Then Exit Sub
-        If tTM.RecState = -1 And (CurTaktStart >= CShort(tTake(tTM.AktTake).TaktStart + tTake(tTM.AktTake).TaktAnz)) Then Exit Sub
+        If tTM.RecState = -1 And (CurTaktStart >= tTake(tTM.AktTake).TaktStart + tTake(tTM.AktTake).TaktAnz) Then Exit Sub
         Dim NextIntervall As Int32
         NextIntervall = NextTakt(tTM.AktBer, tTM.AktTakt, 1, 1, True)
         Call UpdateControls()
@@ -644,8 +621,8 @@ Public Class frmAufnahme
 		ReDim Preserve tTake(UBTMP)
         ReDim tTake(UBTMP).AufnahmeStart(2)
 		With tTake(UBTMP)
-			.Type = 2
-            .Take = CShort(Val(lblTake.Text))
+			.Type = TT_BEWERTUNG
+            .Take = Val(lblTake.Text)
             .TaktStart = GetTaktAnzFromBeginning(tTM.AktBer, tTM.AktTakt)
             .TaktAnz = 1
             .Bewertung = iBew
@@ -688,7 +665,7 @@ Public Class frmAufnahme
 
         'Zeiger steht auf Start der Frequemz von den Zeiten zwischen zwei Midibeats
         'Take --> blebt auf vorheriger ergebniszeitdifferenz (Samplezeit) stehen wie die Bandzeit
-        NewTime = CInt(GetTime(-1))
+        NewTime = GetTime(-1)
         newlen = NewTime - LastTime
         LastTime = NewTime
 
@@ -723,7 +700,7 @@ Public Class frmAufnahme
                 tmrTaktCounter.Enabled = True
                 Exit Sub
             End If
-            tTM.ZeitStapel = CInt(GetTimeFromBeginning(tTM.AktBer, tTM.AktTakt) + tAbschnitt(tTM.AktBer).Takt(tTM.AktTakt).Dauer(1))
+            tTM.ZeitStapel = GetTimeFromBeginning(tTM.AktBer, tTM.AktTakt) + tAbschnitt(tTM.AktBer).Takt(tTM.AktTakt).Dauer(1)
 
             GetTime(tTM.ZeitStapel)
             tTM.ZeitStapel = tTM.ZeitStapel + tAbschnitt(tTM.AktBer).Takt(tTM.AktTakt).Dauer(1)
@@ -757,7 +734,7 @@ Public Class frmAufnahme
         If RecState = -2 Then RecState = tTM.RecState
         If RecState = -1 Or RecState = 2 Then
             'Immer Zeit für den nächsten setzen. Wenn der Timer gerade auf dem nächsten beat ist, ist Verlust passiert => neu anfangen
-            Call frmTakes.AddTakeInfo(3, tTake(tTM.AktTake).Take, CShort(GetTaktAnzFromBeginning(tTM.AktBer, tTM.AktTakt) + 1), 1, 0, True)
+            Call frmTakes.AddTakeInfo(3, tTake(tTM.AktTake).Take, GetTaktAnzFromBeginning(tTM.AktBer, tTM.AktTakt) + 1, 1, 0, True)
         Else
             Call frmTakes.AddTakeInfo(3, tTake(tTM.AktTake).Take, GetTaktAnzFromBeginning(tTM.AktBer, tTM.AktTakt), 1, 0, True)
         End If
@@ -891,9 +868,9 @@ Public Class frmAufnahme
 	'Einstellen von Take/Bewertung
 	Private Sub lblTake_DoubleClick(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles lblTake.DoubleClick
 		Dim j As Int16
-		' Cancel or non-numeric input gives 0 and leaves the take unchanged. CShort throws past
-		' 32767.
-		j = CShort(Val(InputBox("Takewahl", "Bitte den aktuellen Take eingeben!", CStr(tTake(tTM.AktTake).Take))))
+		' Cancel or non-numeric input gives 0 and leaves the take unchanged. A number past 32767
+		' throws.
+		j = Val(InputBox("Takewahl", "Bitte den aktuellen Take eingeben!", CStr(tTake(tTM.AktTake).Take)))
 		If j > 0 Then
 			tTake(tTM.AktTake).Take = j
 		End If
@@ -913,14 +890,9 @@ Public Class frmAufnahme
 	''' </summary>
 	Private Sub tmrBandPosUpdate_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrBandPosUpdate.Tick
 		Dim CSel As Int16
-		Dim Msg As String
-		Dim MsgP As String
 		Try
-			CSel = CShort(frmMidi.cboAuswahl.SelectedIndex)
-			Msg = MSToZeit(frmMidi.GetRecPos(CSel), 0)
-			MsgP = MSToZeit(frmMidi.GetPlayPos(CSel), 0)
-
-			lblBandPos.Text = MSToZeit(frmMidi.GetRecPos(CShort(frmMidi.cboAuswahl.SelectedIndex)), 0)
+			CSel = frmMidi.cboAuswahl.SelectedIndex
+			lblBandPos.Text = MSToZeit(frmMidi.GetRecPos(CSel), 0)
         Catch
         End Try
     End Sub
