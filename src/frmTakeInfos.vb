@@ -10,14 +10,11 @@ Public Class frmTakeInfos
         ' is reused, 6 when the given index is updated.
         Dim tTE As Integer = 0
         Dim Gerät As Short = frmMidi.GetGerNr
-        Dim Merker As Integer
         ' Device 0 shares slot 1. Grid_Zeichnen and ZeitEintragen map the same way, so times are
         ' written and shown from the same slot.
         If Gerät = 0 Then Gerät = 1
         Dim tUBound As Short = UBound(tTake)
         Dim s As Short
-        Dim iID As Integer
-        Dim iFoundId As Integer = iTakeNr
 
         ' An index past the end is treated like -1. For example, with UBound 12, index 15 becomes
         ' new entry 13 unless a matching rating exists.
@@ -29,8 +26,7 @@ Public Class frmTakeInfos
             ' matching entry wins. Pressing the same rating button twice on the same bar reuses one
             ' entry instead of adding another.
             For s = 1 To tUBound
-                iID = s
-                If Type = TT_BEWERTUNG And tTake(iID).Type = TT_BEWERTUNG And tTake(iID).TaktStart = Takt And tTake(iID).TaktAnz = Takte And tTake(iID).Bewertung = Bewertung Then
+                If Type = TT_BEWERTUNG And tTake(s).Type = TT_BEWERTUNG And tTake(s).TaktStart = Takt And tTake(s).TaktAnz = Takte And tTake(s).Bewertung = Bewertung Then
                     iTakeNr = s
                     tTE = 5
                 End If
@@ -47,18 +43,16 @@ Public Class frmTakeInfos
             tTE = 6
         End If
 
-        Merker = iTakeNr
-
-        tTake(Merker).Take = Take
-        tTake(Merker).Type = Type
+        tTake(iTakeNr).Take = Take
+        tTake(iTakeNr).Type = Type
         ' Zero or empty arguments leave the stored value unchanged, so these fields cannot be
         ' cleared here. A grid edit that sets Bewertung to 0 or empties Notiz does not reach
         ' tTake.
-        If Takt > 0 Then tTake(Merker).TaktStart = Takt
-        If Takte > 0 Then tTake(Merker).TaktAnz = Takte
-        If Bewertung <> 0 Then tTake(Merker).Bewertung = Bewertung
-        If Notiz <> "" Then tTake(Merker).Notiz = Notiz
-        If TimePoint > 0 Then tTake(Merker).AufnahmeStart(Gerät) = TimePoint
+        If Takt > 0 Then tTake(iTakeNr).TaktStart = Takt
+        If Takte > 0 Then tTake(iTakeNr).TaktAnz = Takte
+        If Bewertung <> 0 Then tTake(iTakeNr).Bewertung = Bewertung
+        If Notiz <> "" Then tTake(iTakeNr).Notiz = Notiz
+        If TimePoint > 0 Then tTake(iTakeNr).AufnahmeStart(Gerät) = TimePoint
 
         Return tTE
     End Function
@@ -70,7 +64,7 @@ Public Class frmTakeInfos
         Try
             grdTakeInfo.Rows.Clear()
 
-            Dim s, tTTyp, tBew, tTbew As Integer
+            Dim s, tTTyp As Integer
 
             For s = 1 To UBound(tTake)
                 tTTyp = tTake(s).Type
@@ -84,12 +78,6 @@ Public Class frmTakeInfos
                     End If
                 End If
             Next
-
-
-            tTbew = tTM.BewertungStart
-            If tTbew = 0 Then tTbew = 1
-            tBew = tTM.BewertungAnz
-            If tBew = 0 Then tBew = 1
 
 
             With grdTakeInfo
@@ -128,7 +116,7 @@ Public Class frmTakeInfos
         ' Suppresses the lstType MouseUp redraw while the check boxes are set up.
         tSys.NoControlEvents = True
         Dim Setting As Integer
-        Dim Section As Object
+        Dim Section As String
         Dim iKey As Short
 
 
@@ -153,14 +141,6 @@ Public Class frmTakeInfos
                     tTM.btnBewertung(iKey).BackColor = Color.FromArgb(Setting)
                 End If
             Next
-            cmdBew1.BackColor = tTM.btnBewertung(1).BackColor
-            cmdBew2.BackColor = tTM.btnBewertung(2).BackColor
-            cmdBew3.BackColor = tTM.btnBewertung(3).BackColor
-            cmdBew4.BackColor = tTM.btnBewertung(4).BackColor
-            cmdBew5.BackColor = tTM.btnBewertung(5).BackColor
-            cmdBew6.BackColor = tTM.btnBewertung(6).BackColor
-            cmdBew7.BackColor = tTM.btnBewertung(7).BackColor
-
         End If
         ' The default filter shows items 1 to 4; Take, Schnitt and MIDI-Out start unchecked.
         lstType.SetItemChecked(1, True)
@@ -233,13 +213,13 @@ Public Class frmTakeInfos
     End Sub
 
 
-    Private Sub frmBewertungen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
+    Private Sub frmTakeInfos_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
         Grid_Zeichnen()
     End Sub
 
 
 
-    Private Sub frmBewertungen_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmTakeInfos_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Call SetUserFormPropertys(Me)
         frmTakeMon.SwitchView(False)
         frmTakes.ZeigeBewertungen()
@@ -260,13 +240,13 @@ Public Class frmTakeInfos
         End If
     End Sub
     
-    Private Sub frmBewertungen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmTakeInfos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Call InitBewertungen()
         frmTakeMon.SwitchView(True)
     End Sub
 
     Private Sub Bewertung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBew1.Click, cmdBew2.Click, cmdBew3.Click, cmdBew4.Click, cmdBew5.Click, cmdBew6.Click, cmdBew7.Click
-        Dim Section As Object
+        Dim Section As String
         Dim iColor As Integer
         Dim bi As ColorDialog
 
@@ -306,11 +286,9 @@ Public Class frmTakeInfos
 
     Private Sub ZeitEintragen(Optional ByVal RecTime As Boolean = False)
         Dim Gerät As Short = frmMidi.cboAuswahl.SelectedIndex
-        Dim Spalte As Short
         Dim Zeile As Short
         Dim ID As Short
         Dim Zeitpunkt As Integer = frmMidi.GetPlayPos(-1)
-        Dim Merker As Integer
 
         ' SelectedIndex -1 (nothing selected) and 0 both fall back to device slot 1.
         If Gerät < 1 Then Gerät = 1
@@ -319,17 +297,15 @@ Public Class frmTakeInfos
         End If
         If grdTakeInfo.CurrentCell Is Nothing Then Exit Sub
         With grdTakeInfo.CurrentCell
-            Spalte = .ColumnIndex
             Zeile = .RowIndex
             ID = Val(grdTakeInfo.Item("ID", Zeile).Value)
         End With
         ' As in SaveZeile and cmdDel, a row without a valid tTake index is left alone.
         If ID < 1 Or ID > UBound(tTake) Then Exit Sub
-        Merker = ID
 
         tTake(ID).AufnahmeStart(Gerät) = Zeitpunkt
 
-        Call InsertTakeInfo(ID, tTake(Merker).Take, tTake(Merker).Type, Zeitpunkt, tTake(Merker).TaktStart, tTake(Merker).TaktAnz, tTake(Merker).Bewertung, tTake(Merker).Notiz)
+        Call InsertTakeInfo(ID, tTake(ID).Take, tTake(ID).Type, Zeitpunkt, tTake(ID).TaktStart, tTake(ID).TaktAnz, tTake(ID).Bewertung, tTake(ID).Notiz)
 
 
         ' Only this one cell is updated, so the grid keeps its current cell. A full redraw would
@@ -340,12 +316,12 @@ Public Class frmTakeInfos
     Private Sub SaveZeile(ByVal iRow As Short)
         Dim ID As Short
         Dim TakNr As Short
-        Dim Take As Short
+        Dim iZeiger As Short
         Dim Type As Short
         Dim TaktAnz As Short
         Dim Takte As Short
         Dim Bewertung As Short
-        Dim Dauer As Integer
+        Dim Zeitpunkt As Integer
         Dim Notiz As String
         Dim tTE As Short
 
@@ -355,21 +331,21 @@ Public Class frmTakeInfos
             If ID < 1 Or ID > UBound(tTake) Then Return
 
             TakNr = Val(grdTakeInfo.Item("Take", iRow).Value)
-            Take = GetZeigerFromTake(TakNr)
-            Type = 2
-            If Take > 0 Then Type = tTake(ID).Type
+            iZeiger = GetZeigerFromTake(TakNr)
+            Type = TT_BEWERTUNG
+            If iZeiger > 0 Then Type = tTake(ID).Type
             TaktAnz = GetTaktAnzFromBeginning(CStr(.Item("Takt", iRow).Value))
             Takte = Val(.Item("Takte", iRow).Value)
             Bewertung = Val(.Item("Bewertung", iRow).Value)
             Notiz = CStr(.Item("Notiz", iRow).Value)
             If Notiz Is Nothing Then Notiz = ""
 
-            Dauer = ZeitToMS(CStr(.Item("StartTime", iRow).Value), 0)
+            Zeitpunkt = ZeitToMS(CStr(.Item("StartTime", iRow).Value), 0)
 
             ' Rows failing these checks are not stored, and the deferred redraw then restores the
             ' tTake values in the grid.
             If TakNr > -1 And TaktAnz > 0 And Takte > 0 Then
-                tTE = InsertTakeInfo(ID, TakNr, Type, Dauer, TaktAnz, Takte, Bewertung, Notiz)
+                tTE = InsertTakeInfo(ID, TakNr, Type, Zeitpunkt, TaktAnz, Takte, Bewertung, Notiz)
 
                 If tTE = 0 Then
                     Grid_NeueZeile(UBound(tTake) + 1, GetTakeFromZeiger(TakNr), tTake(TakNr).Type, 0, 1, 1, 0, "")
@@ -380,7 +356,7 @@ Public Class frmTakeInfos
 
     End Sub
 
-    Private Sub grdBewertungen_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdTakeInfo.CellEndEdit
+    Private Sub grdTakeInfo_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdTakeInfo.CellEndEdit
         Dim iRow As Integer
 
         With grdTakeInfo
@@ -394,11 +370,11 @@ Public Class frmTakeInfos
         End With
     End Sub
 
-    Private Sub grdBewertungen_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles grdTakeInfo.RowsAdded
+    Private Sub grdTakeInfo_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles grdTakeInfo.RowsAdded
 
     End Sub
 
-    Private Sub grdBewertungen_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdTakeInfo.CellContentClick
+    Private Sub grdTakeInfo_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdTakeInfo.CellContentClick
 
     End Sub
 
@@ -432,7 +408,7 @@ Public Class frmTakeInfos
 
     End Sub
 
-    Private Sub tmrGridPpdate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrGridUpdate.Tick
+    Private Sub tmrGridUpdate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrGridUpdate.Tick
         ' The timer fires once: it is switched off first, so each CellEndEdit gives one redraw.
         tmrGridUpdate.Enabled = False
         Grid_Zeichnen()
