@@ -25,7 +25,7 @@ Public Class frmTakes
     End Sub
     Private Sub grdTakes_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles grdTakes.KeyPress
         ' Space never reaches the grid as a character.
-        If e.KeyChar = Chr(32) Then e.Handled = True
+        If e.KeyChar = " " Then e.Handled = True
     End Sub
     Private Sub grdTakes_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdTakes.KeyUp
     End Sub
@@ -156,7 +156,7 @@ Public Class frmTakes
 #End Region
 #Region "Form Subs"
     Private Sub PrepareTakesGrid()
-        Dim i, ii, j, jj, iStart As Short
+        Dim i, ii, j, iStart As Short
 
         Dim sRowHeaderStyle As New DataGridViewCellStyle
         With sRowHeaderStyle
@@ -196,7 +196,6 @@ Public Class frmTakes
             ' first bar gets a 30-wide column whose header is the section name, or its start bar
             ' when the name is empty. Other bars are 10 wide and have no header text.
             For i = 1 To UBound(tAbschnitt)
-                jj = UBound(tAbschnitt(i).Takt)
                 System.Windows.Forms.Application.DoEvents()
                 For j = 0 To UBound(tAbschnitt(i).Takt)
                     ii = .Columns.Add("", "")
@@ -269,9 +268,7 @@ Public Class frmTakes
         On Error Resume Next
         ' Remembers the column marked last time so it can be deselected on the next call.
         Static iOldCol As Integer
-        Static MarkierbareZeile As Short = 0
         Dim iRow As Short = GetRowFromTake(tTake(tTM.AktTake).Take)
-        MarkierbareZeile = iRow
         Dim CurrCol As Integer = GetTaktAnzFromBeginning(Ber, Takt) + 5
         With grdTakes
             .MultiSelect = False
@@ -295,20 +292,20 @@ Public Class frmTakes
         If iTake > UBound(tTake) Or iRow > grdTakes.Rows.Count - 1 Or iRow < 0 Then Exit Sub
         ' Only Type 0 entries are recorded takes with times. Rating and info entries are skipped.
         If tTake(iTake).Type <> 0 Then Exit Sub
-        Dim sStart, sLaenge, sEnde As Integer
+        Dim iStart, iLaenge, iEnde As Integer
         Dim iGer As Short = frmMidi.cboAuswahl.SelectedIndex
         If iGer < 1 Then iGer = 1
         With tTake(iTake)
-            sStart = .AufnahmeStart(iGer)
-            sLaenge = .MusikDauer
-            sEnde = sStart + sLaenge
+            iStart = .AufnahmeStart(iGer)
+            iLaenge = .MusikDauer
+            iEnde = iStart + iLaenge
         End With
         With grdTakes
-            .Item("Startzeit", iRow).Value = MSToZeit(sStart, 0)
+            .Item("Startzeit", iRow).Value = MSToZeit(iStart, 0)
             ' Stop and Dauer stay blank until a length exists. A start of 60000 ms with length
             ' 90000 gives a stop at 150000.
-            If sLaenge > 0 Then .Item("Endzeit", iRow).Value = MSToZeit(sEnde, 0)
-            If sLaenge > 0 Then .Item("Dauer", iRow).Value = MSToZeit(sLaenge, 0)
+            If iLaenge > 0 Then .Item("Endzeit", iRow).Value = MSToZeit(iEnde, 0)
+            If iLaenge > 0 Then .Item("Dauer", iRow).Value = MSToZeit(iLaenge, 0)
         End With
     End Sub
     Sub ZeitenTakeToGrid(ByVal iTake As Short)
@@ -373,7 +370,6 @@ Public Class frmTakes
                 grdTakes.Item("Von", iRowLastTake).Value = GetBerAndTaktString(tTM.AktBer, tTM.AktTakt, "")
                 tTM.AktTake = iTakeVorhanden
             End With
-            iRowLastTake = grdTakes.Rows.Count - 1
             grdTakes.FirstDisplayedScrollingRowIndex = grdTakes.RowCount - 1
         End If
     End Sub
@@ -455,24 +451,22 @@ Public Class frmTakes
     End Sub
     Sub ZeigeBewertungen()
         On Error Resume Next
-        Dim Zensur, ZzByte As Short
+        Dim Zensur, iTyp As Short
         ' When tTM.btnBewertung is still Nothing, frmTakeInfos is shown and closed before any
         ' colours are read.
         If tTM.btnBewertung Is Nothing Then frmTakeInfos.Show() : frmTakeInfos.Close()
-        Dim iFarbe As Integer
         Dim sText As String
         Dim iRow As Integer
         For iRow = 1 To UBound(tTake)
-            ZzByte = tTake(iRow).Type
+            iTyp = tTake(iRow).Type
             ' Only Type 1 and Type 2 entries are painted. Type 1 shows "f" and Type 2 shows its
             ' rating digit. The cell colour comes from button Zensur + 1.
-            If ZzByte = 2 Or ZzByte = 1 Then
+            If iTyp = TT_BEWERTUNG Or iTyp = 1 Then
                 Zensur = tTake(iRow).Bewertung
-                iFarbe = tTM.btnBewertung(Zensur).BackColor.ToArgb
                 If Zensur >= 0 And Zensur <= 6 Then
-                    Select Case ZzByte
+                    Select Case iTyp
                         Case 1 : sText = "f"
-                        Case 2 : sText = Zensur.ToString
+                        Case TT_BEWERTUNG : sText = Zensur.ToString
                         Case Else : sText = "x"
                     End Select
                     TakteColor(GetRowFromTake(tTake(iRow).Take), tTake(iRow).TaktStart, tTake(iRow).TaktAnz, tTM.btnBewertung(Zensur + 1).BackColor.ToArgb(), sText)
@@ -534,7 +528,7 @@ Public Class frmTakes
             ReDim Preserve tTake(iAnzTakes + 1)
             ReDim tTake(iAnzTakes + 1).AufnahmeStart(UBound(CMidi.tGer))
             tTake(iAnzTakes + 1).Take = GetAktTake()
-            tTake(iAnzTakes + 1).Type = 2
+            tTake(iAnzTakes + 1).Type = TT_BEWERTUNG
             tTake(iAnzTakes + 1).TaktStart = tTM.BewertungStart
             tTake(iAnzTakes + 1).TaktAnz = tTM.BewertungAnz
             tTake(iAnzTakes + 1).Bewertung = Zensur
@@ -660,12 +654,11 @@ Public Class frmTakes
             Dim KeyCode As Short
             KeyCode = e.KeyCode
             Select Case KeyCode
-                ' Numpad 1 to 6 (Keys 97 to 102) are mapped onto digits 1 to 6 (Keys 49 to 54), so
-                ' both work with Ctrl.
-                Case 97 To 102 : KeyCode = KeyCode - 48
+                ' Numpad 1 to 6 are mapped onto digits 1 to 6, so both work with Ctrl.
+                Case Keys.NumPad1 To Keys.NumPad6 : KeyCode = KeyCode - Keys.NumPad0 + Keys.D0
             End Select
             Select Case KeyCode
-                Case 49 To 54 : Call BewertungFuerSelektion(KeyCode - 48)
+                Case Keys.D1 To Keys.D6 : Call BewertungFuerSelektion(KeyCode - Keys.D0)
             End Select
         End If
     End Sub
