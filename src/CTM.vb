@@ -42,7 +42,6 @@ Public Class CTM
     End Sub
 
     Public Shared Sub SetUserFormPropertys(ByVal oForm As Form)
-        Dim i As Integer
         Dim sKey As String = "Takemon"
 
 
@@ -55,14 +54,10 @@ Public Class CTM
             ' earlier save stay in place.
         Else
             SaveSetting(sKey, oForm.Name, "Max", "False")
-            i = oForm.Top
-            SaveSetting(sKey, oForm.Name, "Top", i.ToString)
-            i = oForm.Left
-            SaveSetting(sKey, oForm.Name, "Left", i.ToString)
-            i = oForm.Width
-            SaveSetting(sKey, oForm.Name, "Width", i.ToString)
-            i = oForm.Height
-            SaveSetting(sKey, oForm.Name, "Height", i.ToString)
+            SaveSetting(sKey, oForm.Name, "Top", oForm.Top.ToString)
+            SaveSetting(sKey, oForm.Name, "Left", oForm.Left.ToString)
+            SaveSetting(sKey, oForm.Name, "Width", oForm.Width.ToString)
+            SaveSetting(sKey, oForm.Name, "Height", oForm.Height.ToString)
         End If
 
 
@@ -158,7 +153,7 @@ Public Class CTM
         ' und variable SysExit wird auf False zurückgesetzt
         If tSys.DataChanged Then
             Dim Antwort As MsgBoxResult
-            Antwort = MsgBox("Sollen die Änderungen gespeichert werden?", MsgBoxStyle.Question + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.OkCancel, "Daten wurden geändert")
+            Antwort = MsgBox("Sollen die Änderungen gespeichert werden?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Daten wurden geändert")
             If Antwort = MsgBoxResult.Yes Then
                 ' Speichern und SysExit: True
                 frmTakeMon.DateiSpeichern(tTM.DateiPfad, True, True)
@@ -262,8 +257,8 @@ Public Class CTM
     '   'Deshalb habe ich am Ende diesen Shub eingefügt, der die Take-Variablen auf Vollständigkeit durchsucht
     Public Shared Sub TakesErgaenzen()
 
-        Dim niLastInVar As Short = 9999
-        Dim niFirstInVar As Short = -9999
+        Dim niFirstInVar As Short = 9999
+        Dim niLastInVar As Short = -9999
         Dim niTake As Short
         Dim i As Short
         Dim iSize As Short 'Die Größe des Arrays
@@ -272,20 +267,20 @@ Public Class CTM
         'Erster und Letzter in der Variablen finden
         For i = 1 To UBound(tTake)
             niTake = tTake(i).Take
-            If niTake >= niFirstInVar Then niFirstInVar = niTake
-            If niTake < niLastInVar Then niLastInVar = niTake
+            If niTake >= niLastInVar Then niLastInVar = niTake
+            If niTake < niFirstInVar Then niFirstInVar = niTake
         Next i
 
         ' The range starts at the take in slot 1, which is the lowest only when tTake is sorted.
-        niLastInVar = tTake(1).Take
-        niFirstInVar = frmTakes.GetLastTake()
+        niFirstInVar = tTake(1).Take
+        niLastInVar = frmTakes.GetLastTake()
 
         'Das Feld Take-Array besitzt immer alle Aufnahmen
         'Nach Variationen und Zusammenstellungen werden diese Einträge gelöscht
         'In diesem Fall habe ich die eigentlichen Take dupliziert
         'Um die originalen Takeinformationen zu behalten werden jetzt die fehlenden Einträge
         'nachgetragen
-        For i = niLastInVar To niFirstInVar
+        For i = niFirstInVar To niLastInVar
 
             ' Missing numbers are appended at the end, so the array is unsorted until TakesOrdnen
             ' runs.
@@ -323,7 +318,7 @@ Public Class CTM
 
     End Sub
 
-    Public Shared Function GetLastTake() As Short
+    Public Shared Function GetLastTakeZeiger() As Short
 
         Dim i As Short, iRet As Short
 

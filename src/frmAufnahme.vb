@@ -431,7 +431,7 @@ Public Class frmAufnahme
                 Call MarkiereTaktStartText()
 
                 'Takt soll 1 Takt "vor" Take schrittweise nach Bandzeit laufen. Nicht MuT-Zeiten
-                tTM.AktTake = CTM.GetLastTake()
+                tTM.AktTake = CTM.GetLastTakeZeiger()
                 AufnahmeAusgangsPos()
                 tTake(tTM.AktTake).TaktStart = GetTaktAnzFromBeginning(tTM.AktBer, tTM.AktTakt)
                 ' Recorders get status 3 only when coming from stop. A return from state 2 via
