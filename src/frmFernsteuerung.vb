@@ -50,10 +50,9 @@ Public Class frmFernsteuerung
             Exit Sub
         End If
         'Das TakeMon-Fenster wieder aktivieren
-        Dim iHandle As Integer
-        ' This holds the process Id, not a window handle. It is passed back to CallApp to bring
-        ' this program to the front again.
-        iHandle = Process.GetCurrentProcess.Id
+        Dim iID As Integer
+        ' The process Id is passed back to CallApp to bring this program to the front again.
+        iID = Process.GetCurrentProcess.Id
         If CallApp(s) Then
             'Fenster aktiv: Tasten senden ("(Leertaste)" steht für " ", wie in cmdOK_Click)
             Windows.Forms.SendKeys.SendWait(IIf(txtTasten.Text = "(Leertaste)", " ", txtTasten.Text))
@@ -62,7 +61,7 @@ Public Class frmFernsteuerung
             ' taken from txtWarten when settings are saved.
             Call Warte(tTM.iWarteZeit)
             'Das TakeMon-Fenster wieder aktivieren
-            CallApp("#" & iHandle)
+            CallApp("#" & iID)
         Else
             'Geöffnetes Programm nicht gefunden!
             MsgBox("Die Aufnahmesoftware " & s & "wurde nicht gefunden. Sie muß den gleichen Text enthalten, der von der Software in der Taskleiste unten angezeigt wird.", MsgBoxStyle.Information, "Tasten können nicht gesendet werden")

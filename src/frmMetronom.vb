@@ -6,7 +6,7 @@ Public Class frmMetronom
     Dim iTaktZaehler As Int16 = 2
     Dim iTaktNenner As Int16 = 4
     Dim iTaktZeit As Int32 = 1000
-    Dim iNeuZeit = 1000
+    Dim iNeuZeit As Int32 = 1000
     Dim iAufnahmeMod As Int16 = 0
     Dim iTaktCountDown As Int32 = 0
     Private Sub LEDclear()
@@ -186,9 +186,7 @@ Public Class frmMetronom
         BeatForce()
     End Sub
     Private Function GetMetrum(ByVal TaktMS As Int32, ByVal Zaehler As Int16, ByVal Nenner As Int16) As String
-        Dim sRet As String = ""
-        sRet = GetMetrumFromMS(TaktMS / Zaehler).ToString
-        Return sRet
+        Return GetMetrumFromMS(TaktMS / Zaehler).ToString
     End Function
     Private Function GetMetrumFromMS(ByVal ms As Int32) As Int32
         Return (1000 / ms) * 60

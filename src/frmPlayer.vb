@@ -24,7 +24,7 @@ Public Class frmPlayer
                 Case Keys.Y
                     ' Ctrl+Y imports into the column of the takes grid's current cell; without
                     ' one nothing is imported.
-                    If frmTakes.grdTakes.CurrentCell IsNot Nothing Then frmTakes.ZeitImport(CShort(frmTakes.grdTakes.CurrentCell.ColumnIndex))
+                    If frmTakes.grdTakes.CurrentCell IsNot Nothing Then frmTakes.ZeitImport(frmTakes.grdTakes.CurrentCell.ColumnIndex)
             End Select
         End If
 
@@ -79,11 +79,8 @@ Public Class frmPlayer
 
     Public Function GetPlayPos() As Integer
 
-        Dim Pos As Integer = 0
         ' Seconds to milliseconds, rounded by CInt: 12.3456 s gives 12346.
-        Pos = CInt(Me.AxPlayer.Ctlcontrols.currentPosition * 1000) 'in MS zurückgeben
-
-        Return Pos
+        Return CInt(Me.AxPlayer.Ctlcontrols.currentPosition * 1000) 'in MS zurückgeben
 
     End Function
 
