@@ -1,6 +1,6 @@
 ''' <summary>
-''' The main window's jobs: building the music structure, the session file, going to a bar or a
-''' time.
+''' What the main window does: building the music structure, the session file, going to a bar
+''' or a time.
 ''' </summary>
 Public Class TakeMonTests
 
